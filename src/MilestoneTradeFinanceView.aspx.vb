@@ -150,7 +150,7 @@ Public Partial Class MilestoneTradeFinanceView
         Dim pFromDate As Date
 
         Dim pIsValid As Boolean = True
-        Dim pDate As String = ""
+        Dim pDateField As String = ""
 
         Try
             If uxFromDate.Text.Trim = "" Then
@@ -166,14 +166,14 @@ Public Partial Class MilestoneTradeFinanceView
             End If
 
             If (uxFromDate.Text.Trim <> "") Then
-                ' pDate records which field is being parsed, so the format message names it if
+                ' pDateField records which field is being parsed, so the format message names it if
                 ' CDate fails.
-                pDate = "From"
+                pDateField = "From"
                 pFromDate = CDate(String.Format("{0}/{1}/{2}", uxFromDate.Text.Split("/")(1), uxFromDate.Text.Split("/")(0), uxFromDate.Text.Split("/")(2)))
             End If
 
             If (uxToDate.Text.Trim <> "") Then
-                pDate = "To"
+                pDateField = "To"
                 pToDate = CDate(String.Format("{0}/{1}/{2}", uxToDate.Text.Split("/")(1), uxToDate.Text.Split("/")(0), uxToDate.Text.Split("/")(2)))
             End If
 
@@ -184,7 +184,7 @@ Public Partial Class MilestoneTradeFinanceView
             End If
         Catch ex As Exception
             pIsValid = False
-            MessageBox.Show("Enter " & pDate & " Date in proper  format(DD/MM/YYYY)", MessageBox.eMessageType.Warning)
+            MessageBox.Show("Enter " & pDateField & " Date in proper  format(DD/MM/YYYY)", MessageBox.eMessageType.Warning)
 
         End Try
         ValidateDate = pIsValid
