@@ -17,11 +17,11 @@ Public Class MilestoneTradeFinanceViewTests
         Return Regex.Matches(page, "<td>(\d+/\d+/\d{4}) ").Select(Function(m) m.Groups(1).Value).ToArray()
     End Function
 
-    ' Posts the page back with its state, empty boxes and no filter but for the given name/value pairs.
+    ' Posts the page back with its state, the range 1/11/2026 to 31/1/2027 and no filter but for the given name/value pairs.
     Private Shared Function Post(ByVal page As String, ByVal ParamArray fields As String()) As String
         Dim pForm As New Dictionary(Of String, String) From {
             {"__VIEWSTATE", Value(page, "__VIEWSTATE")}, {"__EVENTVALIDATION", Value(page, "__EVENTVALIDATION")},
-            {"uxSystemID", ""}, {"uxProduct", "0"}, {"uxFromDate", ""}, {"uxToDate", ""}}
+            {"uxSystemID", ""}, {"uxProduct", "0"}, {"uxFromDate", "1/11/2026"}, {"uxToDate", "31/1/2027"}}
         For i = 0 To fields.Length - 1 Step 2
             pForm(fields(i)) = fields(i + 1)
         Next
@@ -29,7 +29,7 @@ Public Class MilestoneTradeFinanceViewTests
     End Function
 
     Private Shared Function Search(ByVal ParamArray fields As String()) As String
-        Return Post(Fetch(""), {"uxFromDate", "1/11/2026", "uxToDate", "31/1/2027", "uxSearch", "Search"}.Concat(fields).ToArray())
+        Return Post(Fetch(""), {"uxSearch", "Search"}.Concat(fields).ToArray())
     End Function
 
     <Fact>
@@ -48,13 +48,13 @@ Public Class MilestoneTradeFinanceViewTests
     Public Sub PagingShowsTheSecondPage()
         Dim pFirst = Search()
         Assert.Equal(10, Dates(pFirst).Length)
-        Dim pSecond = Post(pFirst, "uxFromDate", "1/11/2026", "uxToDate", "31/1/2027", "__EVENTTARGET", "uxMilestoneTradeGrid", "__EVENTARGUMENT", "Page$2")
+        Dim pSecond = Post(pFirst, "__EVENTTARGET", "uxMilestoneTradeGrid", "__EVENTARGUMENT", "Page$2")
         Assert.Equal({"1/6/2027", "1/15/2027", "1/31/2027"}, Dates(pSecond))
     End Sub
 
     <Fact>
     Public Sub ClearEmptiesTheBoxesAndTheFilter()
-        Dim pPage = Post(Search("uxSystemID", "101", "uxProduct", "LC"), "uxSystemID", "101", "uxProduct", "LC", "uxFromDate", "1/11/2026", "uxToDate", "31/1/2027", "uxClear", "Clear")
+        Dim pPage = Post(Search("uxSystemID", "101", "uxProduct", "LC"), "uxSystemID", "101", "uxProduct", "LC", "uxClear", "Clear")
         Assert.Equal("", Value(pPage, "uxSystemID") & Value(pPage, "uxFromDate") & Value(pPage, "uxToDate"))
         Assert.Contains("<option selected=""selected"" value=""0"">", pPage)
         Assert.Empty(Dates(pPage))
